@@ -15,6 +15,7 @@ Module Tilinpaa
     Public frmTpC As New frmYleinenGridiFormi
     Public frmApuTilikarttaC As New frmYleinenGridiFormi
     Public frmPaivakirjaC As New frmYleinenGridiFormi
+    Public frmTpLahtoC As New frmTpLahto
     ''' <summary>
     ''' TPRluvut(row, column) holds formatted figures as text, maxTahtia-1 columns per period. An
     ''' empty string means no figure.

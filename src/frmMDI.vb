@@ -14,6 +14,7 @@ Public Class frmMDI
         End If
 
         gSoftanPolku = gJuurenPolku
+        gAppPath = My.Application.Info.DirectoryPath & "\"
 
         ' oletus on että ei ole demoversio
         gDemoversio = False
@@ -68,6 +69,11 @@ Public Class frmMDI
 
             frmTpLahtoC.MdiParent = Me
             frmTpLahtoC.Show()
+
+            ' Lomake on ladattu: seurantakohteiden listat täytetään ja niiden valinnat palautetaan.
+            gMDIformiLatautumassa = False
+            AlustaKustannuspaikkaCombot()
+            se_LueFormi(gSoftanPolku & "tplahtoc.oma", frmTpLahtoC, 2)
 
         End If
 

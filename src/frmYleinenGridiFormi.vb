@@ -16,7 +16,7 @@ Public Class frmYleinenGridiFormi
     Private Sub LopetaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LopetaToolStripMenuItem.Click
         ' End stops the process at once, so this save must happen before it.
         If gTyovaihe = "tilirunkolaskelmavertailu" Then
-            EuroYht.se_TallennaFormi(gSoftanPolku & "tpkaikki.oma", frmTpLahtoC)
+            EuroYht.se_TallennaFormi(gSoftanPolku & "tplahtoc.oma", frmTpLahtoC)
         End If
         End
     End Sub
