@@ -90,8 +90,7 @@ Public Class frmTpLahto
 
     Private Sub cmdPaivakirja_Click(sender As Object, e As EventArgs) Handles cmdPaivakirja.Click
 
-        frmPaivakirjaValitse.MdiParent = frmMDI
-        frmPaivakirjaValitse.Show()
+        frmPaivakirjaValitse.Show(frmMDI)
 
     End Sub
 

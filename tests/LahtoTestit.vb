@@ -4,6 +4,22 @@ Imports EldaTor
 Public Class LahtoTestit
 
     <Fact>
+    Public Sub TietokannanPaivakirjatJaSeurantakentanArvotListoihin()
+        Dim kansio As String = Valmistele()
+        frmTpLahtoC.txtTilikausitietokanta.Text = Tietokanta(kansio, TestiSql)
+        Assert.Equal({"pk_Helmikuu", "pk_Tammikuu"}, frmTpLahtoC.lstPaivakirjat.Items.Cast(Of String))
+        Assert.Equal(Path.GetFileName(kansio.TrimEnd("/"c)), gYrityksenNimi)
+        Assert.Equal("tk2026", gTilikaudenNimi)
+
+        frmTpLahtoC.lstPaivakirjat.SetSelected(0, True)
+        Assert.Equal({"A1"}, frmTpLahtoC.lstKustannuspaikat.Items.Cast(Of String))
+        frmTpLahtoC.cboYksiKpKentta.SelectedItem = "Selite1"
+        Assert.Equal({"Kassa", "Palkka"}, frmTpLahtoC.cboYksiKpOn.Items.Cast(Of String))
+        Assert.Equal({"Kassa", "Palkka"}, frmTpLahtoC.lstKustannuspaikat.Items.Cast(Of String))
+        Assert.Equal("Koko yritys selite1:ittäin, selite1:istä:", frmTpLahtoC.cmdSqlTpTulosteKustP.Text)
+    End Sub
+
+    <Fact>
     Public Sub TallennetutAsetuksetPalaavatLomakkeenLatauksessa()
         Valmistele()
         Dim vanha As New frmTpLahto
