@@ -17,17 +17,10 @@ Module EuroYht
     Private Declare Function GetDesktopWindow Lib "user32" () As Long
 
     ''' <summary>
-    ''' Opens DocName with its associated program through the shell "Open" verb, with the
-    ''' desktop window as owner. The working folder is fixed, so relative paths inside the
-    ''' opened document resolve from there.
+    ''' Opens DocName with its associated program through the shell "Open" verb.
     ''' </summary>
     Function StartExe(ByVal exeName As String, ByVal DocName As String) As Long
-        Dim m_lR As Long
-        m_lR = GetDesktopWindow()
-
-        ' Show command 1 opens the window in its normal size and position. The return value
-        ' comes straight from ShellExecute.
-        StartExe = ShellExecute(m_lR, "Open", DocName, "", "c:\mik4\winkp\softa", 1)
+        System.Diagnostics.Process.Start(DocName)
 
     End Function
 

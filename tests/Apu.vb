@@ -95,14 +95,36 @@ INSERT INTO pk_Helmikuu VALUES (5, '2026-02-06', 'MY', 'L3', 'A1', 'Kassa', '', 
         Return tekstit
     End Function
 
-    ' The cell of column sarake on the grid row whose text (before that column) is teksti.
+    ' The grid row that has a cell whose text is teksti.
+    Function Rivi(grd As DataGridView, teksti As String) As DataGridViewRow
+        Return grd.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) ("" & c.Value).Trim() = teksti))
+    End Function
+
     Function Solu(grd As DataGridView, teksti As String, sarake As String) As String
-        For Each rivi As DataGridViewRow In grd.Rows
-            For c As Integer = 0 To grd.Columns(sarake).Index - 1
-                If ("" & rivi.Cells(c).Value).Trim() = teksti Then Return "" & rivi.Cells(sarake).Value
-            Next
+        Return "" & Rivi(grd, teksti).Cells(sarake).Value
+    End Function
+
+    ' The tests' own xdg-open, first on PATH: it writes each file it is given to avatut.txt.
+    Private ReadOnly avaajanKansio As String = AsennaAvaaja()
+
+    Private Function AsennaAvaaja() As String
+        Dim kansio As String = Path.Combine(Path.GetTempPath(), "eldator-testit", "avaaja" & Guid.NewGuid().ToString("N")) & "/"
+        Directory.CreateDirectory(kansio)
+        File.WriteAllText(kansio & "xdg-open", "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & kansio & "avatut.txt""" & vbLf)
+        Shell("chmod +x """ & kansio & "xdg-open""", AppWinStyle.Hide, True)
+        Environment.SetEnvironmentVariable("PATH", kansio & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Return kansio
+    End Function
+
+    ' The files handed to xdg-open while toimi ran.
+    Function Avatut(toimi As Action) As String()
+        File.Delete(avaajanKansio & "avatut.txt")
+        toimi()
+        For kerta As Integer = 1 To 100
+            If File.Exists(avaajanKansio & "avatut.txt") Then Exit For
+            Threading.Thread.Sleep(50)
         Next
-        Return Nothing
+        Return File.ReadAllLines(avaajanKansio & "avatut.txt")
     End Function
 
 End Module

@@ -24,6 +24,11 @@ Public Class SaantoTestit
     End Sub
 
     <Fact>
+    Public Sub AnsiksiMerkkiMerkilta()
+        Assert.Equal("ä x", merkisto_MerkkijonoUnicodestaANSIksi("äΩx"))
+    End Sub
+
+    <Fact>
     Public Sub SummaLohkoJaVoittorivit()
         Valmistele()
         Dim rivit As String(,) = {
