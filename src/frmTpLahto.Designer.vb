@@ -78,7 +78,7 @@ Partial Class frmTpLahto
         '
         Me.txtTilikausitietokanta.Location = New System.Drawing.Point(190, 14)
         Me.txtTilikausitietokanta.Name = "txtTilikausitietokanta"
-        Me.txtTilikausitietokanta.Size = New System.Drawing.Size(680, 22)
+        Me.txtTilikausitietokanta.Size = New System.Drawing.Size(816, 22)
         Me.txtTilikausitietokanta.TabIndex = 1
         '
         'cmdTilirunko
@@ -94,7 +94,7 @@ Partial Class frmTpLahto
         '
         Me.txtTilirunko.Location = New System.Drawing.Point(190, 46)
         Me.txtTilirunko.Name = "txtTilirunko"
-        Me.txtTilirunko.Size = New System.Drawing.Size(680, 22)
+        Me.txtTilirunko.Size = New System.Drawing.Size(816, 22)
         Me.txtTilirunko.TabIndex = 3
         '
         'lstPaivakirjat
@@ -121,7 +121,7 @@ Partial Class frmTpLahto
         Me.grpYksiKp.Controls.Add(Me.cmdSqlTpTulosteYksiKp)
         Me.grpYksiKp.Location = New System.Drawing.Point(190, 76)
         Me.grpYksiKp.Name = "grpYksiKp"
-        Me.grpYksiKp.Size = New System.Drawing.Size(290, 84)
+        Me.grpYksiKp.Size = New System.Drawing.Size(330, 84)
         Me.grpYksiKp.TabIndex = 6
         Me.grpYksiKp.Text = "Seurantakenttä ja seurantakohde"
         '
@@ -132,22 +132,22 @@ Partial Class frmTpLahto
         Me.cboYksiKpKentta.Items.AddRange(New Object() {"Tositenumero", "Paivamaara", "Tositelaji", "Laskunnumero", "Kustannuspaikka", "Selite1", "Selite2", "Debet", "Kredit"})
         Me.cboYksiKpKentta.Location = New System.Drawing.Point(8, 20)
         Me.cboYksiKpKentta.Name = "cboYksiKpKentta"
-        Me.cboYksiKpKentta.Size = New System.Drawing.Size(134, 24)
+        Me.cboYksiKpKentta.Size = New System.Drawing.Size(154, 24)
         Me.cboYksiKpKentta.TabIndex = 0
         '
         'cboYksiKpOn
         '
         Me.cboYksiKpOn.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cboYksiKpOn.Location = New System.Drawing.Point(148, 20)
+        Me.cboYksiKpOn.Location = New System.Drawing.Point(168, 20)
         Me.cboYksiKpOn.Name = "cboYksiKpOn"
-        Me.cboYksiKpOn.Size = New System.Drawing.Size(134, 24)
+        Me.cboYksiKpOn.Size = New System.Drawing.Size(154, 24)
         Me.cboYksiKpOn.TabIndex = 1
         '
         'cmdSqlTpTulosteYksiKp
         '
         Me.cmdSqlTpTulosteYksiKp.Location = New System.Drawing.Point(8, 50)
         Me.cmdSqlTpTulosteYksiKp.Name = "cmdSqlTpTulosteYksiKp"
-        Me.cmdSqlTpTulosteYksiKp.Size = New System.Drawing.Size(274, 26)
+        Me.cmdSqlTpTulosteYksiKp.Size = New System.Drawing.Size(314, 26)
         Me.cmdSqlTpTulosteYksiKp.TabIndex = 2
         Me.cmdSqlTpTulosteYksiKp.Text = "Seurantakohde kuukausittain"
         Me.cmdSqlTpTulosteYksiKp.UseVisualStyleBackColor = True
@@ -156,7 +156,7 @@ Partial Class frmTpLahto
         '
         Me.cmdSqlTpTulosteKustP.Location = New System.Drawing.Point(190, 166)
         Me.cmdSqlTpTulosteKustP.Name = "cmdSqlTpTulosteKustP"
-        Me.cmdSqlTpTulosteKustP.Size = New System.Drawing.Size(290, 40)
+        Me.cmdSqlTpTulosteKustP.Size = New System.Drawing.Size(330, 44)
         Me.cmdSqlTpTulosteKustP.TabIndex = 7
         Me.cmdSqlTpTulosteKustP.Text = "Koko yritys kustannuspaikoittain, kustannuspaikoista:"
         Me.cmdSqlTpTulosteKustP.UseVisualStyleBackColor = True
@@ -164,16 +164,16 @@ Partial Class frmTpLahto
         'lstKustannuspaikat
         '
         Me.lstKustannuspaikat.SelectionMode = System.Windows.Forms.SelectionMode.MultiExtended
-        Me.lstKustannuspaikat.Location = New System.Drawing.Point(190, 210)
+        Me.lstKustannuspaikat.Location = New System.Drawing.Point(190, 214)
         Me.lstKustannuspaikat.Name = "lstKustannuspaikat"
-        Me.lstKustannuspaikat.Size = New System.Drawing.Size(290, 210)
+        Me.lstKustannuspaikat.Size = New System.Drawing.Size(330, 206)
         Me.lstKustannuspaikat.TabIndex = 8
         '
         'cmdSqlTpTulosteKuukausittain
         '
         Me.cmdSqlTpTulosteKuukausittain.Location = New System.Drawing.Point(190, 426)
         Me.cmdSqlTpTulosteKuukausittain.Name = "cmdSqlTpTulosteKuukausittain"
-        Me.cmdSqlTpTulosteKuukausittain.Size = New System.Drawing.Size(290, 28)
+        Me.cmdSqlTpTulosteKuukausittain.Size = New System.Drawing.Size(330, 28)
         Me.cmdSqlTpTulosteKuukausittain.TabIndex = 9
         Me.cmdSqlTpTulosteKuukausittain.Text = "Koko yritys kuukausittain"
         Me.cmdSqlTpTulosteKuukausittain.UseVisualStyleBackColor = True
@@ -184,9 +184,9 @@ Partial Class frmTpLahto
         Me.grpYksiKpOsalla.Controls.Add(Me.txtYksiKpOsallaMonennestako)
         Me.grpYksiKpOsalla.Controls.Add(Me.txtYksiKpOsallaTeksti)
         Me.grpYksiKpOsalla.Controls.Add(Me.cmdSqlTpTulosteYksiKpOsalla)
-        Me.grpYksiKpOsalla.Location = New System.Drawing.Point(490, 76)
+        Me.grpYksiKpOsalla.Location = New System.Drawing.Point(530, 76)
         Me.grpYksiKpOsalla.Name = "grpYksiKpOsalla"
-        Me.grpYksiKpOsalla.Size = New System.Drawing.Size(380, 84)
+        Me.grpYksiKpOsalla.Size = New System.Drawing.Size(476, 84)
         Me.grpYksiKpOsalla.TabIndex = 10
         Me.grpYksiKpOsalla.Text = "Kentän osa: kenttä, monennestako merkistä, teksti"
         '
@@ -211,14 +211,14 @@ Partial Class frmTpLahto
         '
         Me.txtYksiKpOsallaTeksti.Location = New System.Drawing.Point(220, 20)
         Me.txtYksiKpOsallaTeksti.Name = "txtYksiKpOsallaTeksti"
-        Me.txtYksiKpOsallaTeksti.Size = New System.Drawing.Size(152, 22)
+        Me.txtYksiKpOsallaTeksti.Size = New System.Drawing.Size(248, 22)
         Me.txtYksiKpOsallaTeksti.TabIndex = 2
         '
         'cmdSqlTpTulosteYksiKpOsalla
         '
         Me.cmdSqlTpTulosteYksiKpOsalla.Location = New System.Drawing.Point(8, 50)
         Me.cmdSqlTpTulosteYksiKpOsalla.Name = "cmdSqlTpTulosteYksiKpOsalla"
-        Me.cmdSqlTpTulosteYksiKpOsalla.Size = New System.Drawing.Size(364, 26)
+        Me.cmdSqlTpTulosteYksiKpOsalla.Size = New System.Drawing.Size(460, 26)
         Me.cmdSqlTpTulosteYksiKpOsalla.TabIndex = 3
         Me.cmdSqlTpTulosteYksiKpOsalla.Text = "Koko yritys kentän osan mukaan"
         Me.cmdSqlTpTulosteYksiKpOsalla.UseVisualStyleBackColor = True
@@ -229,11 +229,11 @@ Partial Class frmTpLahto
         Me.grpSeuranta.Controls.Add(Me.txtSeurantaMerkista)
         Me.grpSeuranta.Controls.Add(Me.txtSeurantaMerkkia)
         Me.grpSeuranta.Controls.Add(Me.cmdSqlTpTulosteSeuranta)
-        Me.grpSeuranta.Location = New System.Drawing.Point(490, 166)
+        Me.grpSeuranta.Location = New System.Drawing.Point(530, 166)
         Me.grpSeuranta.Name = "grpSeuranta"
-        Me.grpSeuranta.Size = New System.Drawing.Size(380, 84)
+        Me.grpSeuranta.Size = New System.Drawing.Size(476, 84)
         Me.grpSeuranta.TabIndex = 11
-        Me.grpSeuranta.Text = "Seurantakohde kentästä: kenttä, mistä merkistä, montako merkkiä"
+        Me.grpSeuranta.Text = "Seurantakohde kentän osasta: kenttä, mistä merkistä, montako"
         '
         'cboSeurantaKentta
         '
@@ -263,7 +263,7 @@ Partial Class frmTpLahto
         '
         Me.cmdSqlTpTulosteSeuranta.Location = New System.Drawing.Point(8, 50)
         Me.cmdSqlTpTulosteSeuranta.Name = "cmdSqlTpTulosteSeuranta"
-        Me.cmdSqlTpTulosteSeuranta.Size = New System.Drawing.Size(364, 26)
+        Me.cmdSqlTpTulosteSeuranta.Size = New System.Drawing.Size(460, 26)
         Me.cmdSqlTpTulosteSeuranta.TabIndex = 3
         Me.cmdSqlTpTulosteSeuranta.Text = "Koko yritys seurantakohteittain"
         Me.cmdSqlTpTulosteSeuranta.UseVisualStyleBackColor = True
@@ -277,11 +277,11 @@ Partial Class frmTpLahto
         Me.grpSS.Controls.Add(Me.txtSSseukohMonennestako)
         Me.grpSS.Controls.Add(Me.txtSSseukohTeksti)
         Me.grpSS.Controls.Add(Me.cmdSqlTpTulosteSS)
-        Me.grpSS.Location = New System.Drawing.Point(490, 256)
+        Me.grpSS.Location = New System.Drawing.Point(530, 256)
         Me.grpSS.Name = "grpSS"
-        Me.grpSS.Size = New System.Drawing.Size(380, 114)
+        Me.grpSS.Size = New System.Drawing.Size(476, 114)
         Me.grpSS.TabIndex = 12
-        Me.grpSS.Text = "Seurantakohteet (kenttä, mistä, montako) seurantakohteesta (kenttä, mistä, teksti)"
+        Me.grpSS.Text = "Kohteet: kenttä, mistä, montako / rajaus: kenttä, mistä, teksti"
         '
         'cboSSkps
         '
@@ -328,14 +328,14 @@ Partial Class frmTpLahto
         '
         Me.txtSSseukohTeksti.Location = New System.Drawing.Point(220, 50)
         Me.txtSSseukohTeksti.Name = "txtSSseukohTeksti"
-        Me.txtSSseukohTeksti.Size = New System.Drawing.Size(152, 22)
+        Me.txtSSseukohTeksti.Size = New System.Drawing.Size(248, 22)
         Me.txtSSseukohTeksti.TabIndex = 5
         '
         'cmdSqlTpTulosteSS
         '
         Me.cmdSqlTpTulosteSS.Location = New System.Drawing.Point(8, 80)
         Me.cmdSqlTpTulosteSS.Name = "cmdSqlTpTulosteSS"
-        Me.cmdSqlTpTulosteSS.Size = New System.Drawing.Size(364, 26)
+        Me.cmdSqlTpTulosteSS.Size = New System.Drawing.Size(460, 26)
         Me.cmdSqlTpTulosteSS.TabIndex = 6
         Me.cmdSqlTpTulosteSS.Text = "Seurantakohteittain seurantakohteesta"
         Me.cmdSqlTpTulosteSS.UseVisualStyleBackColor = True
@@ -344,9 +344,9 @@ Partial Class frmTpLahto
         '
         Me.grpTarkkuus.Controls.Add(Me.cboTarkkuus)
         Me.grpTarkkuus.Controls.Add(Me.cmdLeikepoydalle)
-        Me.grpTarkkuus.Location = New System.Drawing.Point(490, 376)
+        Me.grpTarkkuus.Location = New System.Drawing.Point(530, 376)
         Me.grpTarkkuus.Name = "grpTarkkuus"
-        Me.grpTarkkuus.Size = New System.Drawing.Size(380, 78)
+        Me.grpTarkkuus.Size = New System.Drawing.Size(476, 78)
         Me.grpTarkkuus.TabIndex = 13
         Me.grpTarkkuus.Text = "Tarkkuus"
         '
@@ -364,7 +364,7 @@ Partial Class frmTpLahto
         '
         Me.cmdLeikepoydalle.Location = New System.Drawing.Point(136, 18)
         Me.cmdLeikepoydalle.Name = "cmdLeikepoydalle"
-        Me.cmdLeikepoydalle.Size = New System.Drawing.Size(236, 26)
+        Me.cmdLeikepoydalle.Size = New System.Drawing.Size(332, 26)
         Me.cmdLeikepoydalle.TabIndex = 1
         Me.cmdLeikepoydalle.Text = "Vertailu leikepöydälle"
         Me.cmdLeikepoydalle.UseVisualStyleBackColor = True
@@ -373,14 +373,14 @@ Partial Class frmTpLahto
         '
         Me.ProgressBar1.Location = New System.Drawing.Point(12, 464)
         Me.ProgressBar1.Name = "ProgressBar1"
-        Me.ProgressBar1.Size = New System.Drawing.Size(858, 20)
+        Me.ProgressBar1.Size = New System.Drawing.Size(994, 20)
         Me.ProgressBar1.TabIndex = 14
         '
         'frmTpLahto
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(8.0!, 16.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(884, 496)
+        Me.ClientSize = New System.Drawing.Size(1018, 496)
         Me.Controls.Add(Me.ProgressBar1)
         Me.Controls.Add(Me.grpTarkkuus)
         Me.Controls.Add(Me.grpSS)
