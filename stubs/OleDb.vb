@@ -88,7 +88,7 @@ Namespace Global.System.Data.OleDb
             Dim tulos As DataTable = arvot.Clone()
             tulos.Columns.RemoveAt(riviSarakkeita + 1)
             tulos.Columns.RemoveAt(riviSarakkeita)
-            For Each sarake As DataRow In yhteys.Hae("SELECT DISTINCT [~sarake] FROM (" & ryhmat & ") ORDER BY 1").Rows
+            For Each sarake As DataRow In New DataView(arvot, "", "[~sarake]", DataViewRowState.CurrentRows).ToTable(True, "~sarake").Rows
                 tulos.Columns.Add(Otsikko(sarake(0)), GetType(Double))
             Next
 
@@ -96,8 +96,9 @@ Namespace Global.System.Data.OleDb
             Dim avain As String = Nothing
             For Each rivi As DataRow In arvot.Rows
                 Dim riviArvot As Object() = rivi.ItemArray.Take(riviSarakkeita).ToArray()
-                If String.Join(vbTab, riviArvot) <> avain Then
-                    avain = String.Join(vbTab, riviArvot)
+                Dim riviAvain As String = String.Join(vbTab, riviArvot)
+                If riviAvain <> avain Then
+                    avain = riviAvain
                     tulosRivi = tulos.Rows.Add(riviArvot)
                 End If
                 tulosRivi(Otsikko(rivi(riviSarakkeita))) = rivi(riviSarakkeita + 1)
