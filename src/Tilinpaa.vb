@@ -70,9 +70,8 @@ Module Tilinpaa
         Static tahdet As String
         Static kausi As Integer
 
-        ' Static: the precision is read from the combo only while it is still 0, so later calls
-        ' keep the first value chosen.
-        If tarkkuus = 0 Then tarkkuus = fe_yleisVal(frmTpLahtoC.cboTarkkuus.SelectedItem)
+        ' The precision is read from the combo on every call.
+        tarkkuus = fe_yleisVal(frmTpLahtoC.cboTarkkuus.SelectedItem)
         ' All 400 TPR rows are always walked, whatever the caller passed.
         maxRiveja = 400
         taseLohkoja = 0
@@ -189,8 +188,8 @@ Module Tilinpaa
                 Next sarake
                 ' rivillaLukuja holds only 0 or -1, so the bitwise Not acts as a Boolean test.
                 ' Rows that printed figures already ended their line, and page-break and nollaus
-                ' rows add no empty line.
-                If TPR(rivi).kerroin = "sivunvaihto" Or TPR(rivi).kerroin = "nollaus" Then rivillaLukuja = -1
+                ' rows without text add no empty line; their tabs are dropped.
+                If (TPR(rivi).kerroin = "sivunvaihto" Or TPR(rivi).kerroin = "nollaus") And ilmanTahtia(TPR(rivi).teksti) = "" Then rivillaLukuja = -1 : teksti = teksti.TrimEnd(ControlChars.Tab)
                 If Not rivillaLukuja Then teksti = teksti & vbCrLf
             End If
         Next rivi
@@ -227,16 +226,16 @@ Module Tilinpaa
         Dim grid As DataGridView
         Dim gridSarake, i As Integer
         Dim aikaleima As String = "" & Now
-        ' Now is formatted by the current culture. Only colons are removed, and the file is opened
-        ' for appending, so two runs in the same second write to one file.
-        aikaleima = aikaleima.Replace(":", "")
+        ' Now is formatted by the current culture. Colons and slashes are removed, and the file is
+        ' overwritten, so a run in the same second as an earlier one replaces its file.
+        aikaleima = aikaleima.Replace(":", "").Replace("/", "")
         Dim sarakeNimi As String
         Dim rivit() As String
         Dim kirjoittaja As StreamWriter
         Dim taulu As DataTable
         Dim tiedosto As String = gAppPath & "~tp_" & aikaleima & ".xls"
         ' Written as UTF-16; File.ReadAllLines later detects this from the byte order mark.
-        kirjoittaja = My.Computer.FileSystem.OpenTextFileWriter(tiedosto, True, Encoding.Unicode)
+        kirjoittaja = My.Computer.FileSystem.OpenTextFileWriter(tiedosto, False, Encoding.Unicode)
         tarkkuus = fe_yleisVal(frmTpLahtoC.cboTarkkuus.SelectedItem)
         maxRiveja = 400
         taseAlkanut = False
@@ -278,7 +277,7 @@ Module Tilinpaa
                     teksti = teksti & vbTab
                 Next sarake
                 For sarake = 1 To kausia
-                    teksti = teksti & "===" & vbTab & vbTab
+                    teksti = teksti & "===" & vbTab
                 Next sarake
                 kirjoittaja.WriteLine(merkisto_MerkkijonoUnicodestaANSIksi(teksti))
                 teksti = ""
@@ -346,7 +345,8 @@ Module Tilinpaa
                         rivillaLukuja = True
                     End If
                 Next sarake
-                If TPR(runkoRivi).kerroin = "sivunvaihto" Or TPR(runkoRivi).kerroin = "nollaus" Then rivillaLukuja = True
+                ' Page-break and nollaus rows without text add no line; their tabs are dropped.
+                If (TPR(runkoRivi).kerroin = "sivunvaihto" Or TPR(runkoRivi).kerroin = "nollaus") And ilmanTahtia(TPR(runkoRivi).teksti) = "" Then rivillaLukuja = True : teksti = ""
                 If Not rivillaLukuja Then
                     kirjoittaja.WriteLine(merkisto_MerkkijonoUnicodestaANSIksi(teksti))
                     teksti = ""
@@ -382,12 +382,12 @@ Module Tilinpaa
             frmTpLahtoC.ProgressBar1.Value = rivi
             riveja = riveja + 1
             Try
-                ' A line with fewer fields than the table has columns fails inside the loop, and
-                ' the empty Catch skips it without adding the row.
+                ' A line with fewer fields than the table has columns leaves the rest of the row
+                ' empty.
                 ReDim kentat(UBound(gSaraOtsikko) + maxTahtia + 1)
                 kentat = rivit(rivi).Split(ControlChars.Tab)
                 uusiRivi = taulu.NewRow
-                For kentta = 0 To taulu.Columns.Count - 1
+                For kentta = 0 To Math.Min(taulu.Columns.Count, kentat.Length) - 1
                     uusiRivi(kentta) = kentat(kentta)
                 Next kentta
                 taulu.Rows.Add(uusiRivi)
@@ -454,7 +454,7 @@ Module Tilinpaa
         ' After "-" an upper bound follows; after "," or at the end the number stands alone.
         ' "3000-3999,4100" gives "(Tilinumero >= '3000' AND Tilinumero <= '3999') OR (Tilinumero
         ' >= '4100' AND Tilinumero <= '4100')".
-        tnro = ala
+        tnro = ala.Replace(" ", "")
         TiliehtoAlaTilista = ""
         While tnro <> ""
             valiala = 0
@@ -531,9 +531,9 @@ Module Tilinpaa
                 luettu = ""
             End If
             TPR(riviNro).kerroin = luettu
-            riviNro = riviNro + 1
         Loop
 L0:
+        If Not lukija Is Nothing Then lukija.Close()
     End Sub
 
     ' Tuloslaskelmavertailun muodostus valitusta tilirungosta ja päiväkirjoista
@@ -581,18 +581,14 @@ L0:
                 lkm = -1
                 riviNro = 0
                 ekaRivi = True
+                ReDim TPR(400)
                 Do
                     riviNro = riviNro + 1
                     rivi = lukija.ReadLine()
                     If rivi Is Nothing Then Exit Do
                     If rivi = "null" Then rivi = ""
-                    If ekaRivi And Len(rivi) >= 2 Then
-                        rivi = Right(rivi, Len(rivi) - 2)
-                        ekaRivi = False
-                    End If
-                    ' TPR is not reset here, so rows past the end of this file keep whatever an
-                    ' earlier load left in them. On end of file in the middle of a record, the
-                    ' fields read so far stay in place.
+                    ' TPR is emptied above, so rows past the end of this file stay empty. On end
+                    ' of file in the middle of a record, the fields read so far stay in place.
                     TPR(riviNro).teksti = "" & rivi
                     rivi = lukija.ReadLine()
                     If rivi Is Nothing Then Exit Do
@@ -793,7 +789,7 @@ L0:
                     End If
                 Next
                 ' Drops the last comma of the value list and closes the IN list.
-                filtteri = filtteri.Substring(0, filtteri.Length - 1) & ")"
+                filtteri = filtteri.TrimEnd(","c) & ")"
                 debetSql = "SELECT Tilinumero, ALVtunnus, Tilinnimi, " & summaSarake & ", Sum(Summa) AS Dyht, Max(0) AS Kyht FROM Tilikartta INNER JOIN (" & sql_lause_tilikartta & " ) a ON Tilikartta.Tilinumero = a.Debet " & filtteri & " GROUP BY Tilinumero, ALVtunnus, Tilinnimi,  " & summaSarake & " ORDER BY Tilinumero"
                 kreditSql = "SELECT Tilinumero, ALVtunnus, Tilinnimi, " & summaSarake & ", Max(0) AS Dyht, Sum(Summa) AS Kyht FROM Tilikartta INNER JOIN (" & sql_lause_tilikartta & " ) b ON Tilikartta.Tilinumero = b.Kredit " & filtteri & "  GROUP BY Tilinumero, ALVtunnus, Tilinnimi, " & summaSarake & " ORDER BY Tilinumero"
                 sql_lause_tilikartta = "SELECT Tilinumero, ALVtunnus, Tilinnimi, " & summaSarake & ", Sum(Dyht) AS DebetYht, Sum(Kyht) AS KreditYht FROM (" & debetSql & " UNION " & kreditSql & ") GROUP BY Tilinumero, ALVtunnus, Tilinnimi,  " & summaSarake & ""

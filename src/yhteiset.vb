@@ -56,7 +56,7 @@ Module yhteiset
     End Function
     ''' <summary>
     ''' Each byte becomes the character with the same code via ChrW. The temp file in gAppPath is
-    ''' overwritten on every call.
+    ''' overwritten on every call, as UTF-16 text with a byte order mark.
     ''' </summary>
     Sub merkisto_LueANSItiedostoUnicodeTiedostoksi(tsto As String)
         'Tätä käytet kun olet tehnyt tiedoston  EI UNICODE -tiedostoksi, mutta se sinun pitäisi lukea
@@ -80,8 +80,8 @@ Module yhteiset
                         kid = Chr(asc)
                         utfmerkisto = utfmerkisto & ChrW(asc)
                     Loop
-                    ' BinaryWriter.Write(String) writes a length prefix before the UTF-8 text.
-                    sk.Write(utfmerkisto)
+                    sk.Write(System.Text.Encoding.Unicode.GetPreamble())
+                    sk.Write(System.Text.Encoding.Unicode.GetBytes(utfmerkisto))
                     sk.Close()
                 End Using
 

@@ -28,6 +28,35 @@ Public Class RaporttiTestit
         Assert.Equal("208,00", Solu(frmTpC.grd, "Tilikauden voitto", "[Tammikuu]"))
         Assert.Equal("230,00", Solu(frmTpC.grd, "Tilikauden voitto", "[Helmikuu]"))
         Assert.Equal("Tilien saldot koko yrityksestä kuukausittain:", frmApuTilikarttaC.Text)
+        ' Heading rows have fewer fields than the grid has columns and are still shown, also
+        ' the one after the nollaus row.
+        Assert.Equal("", Solu(frmTpC.grd, "Kulut", "[Tammikuu]"))
+        Assert.Equal("", Solu(frmTpC.grd, "Liikevaihto", "[Tammikuu]"))
+
+        ' A run in the same second as an earlier one replaces the earlier file.
+        For sekunti As Integer = 0 To 2
+            File.WriteAllText(gAppPath & "~tp_" & ("" & Now.AddSeconds(sekunti)).Replace(":", "") & ".xls", "Vanha" & vbCrLf, Text.Encoding.Unicode)
+        Next
+        frmTpLahtoC.cmdSqlTpTulosteKuukausittain.PerformClick()
+        Assert.DoesNotContain("Vanha", frmTpC.grd.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr("" & r.Cells(0).Value)))
+    End Sub
+
+    <Fact>
+    Public Sub NollausriviIlmanTekstiaEiSiirraSeuraavaaRivia()
+        ValitseTestiaineisto({"null", "null", "null", "nollaus", "**Myynti", "3000", "3999", "-1"})
+        frmTpLahtoC.cmdSqlTpTulosteKuukausittain.PerformClick()
+        Assert.Equal("372,00", Solu(frmTpC.grd, "Myynti", "[Tammikuu]"))
+    End Sub
+
+    <Fact>
+    Public Sub TilirunkoLuetaanSellaisenaanIlmanEdellisenRiveja()
+        Dim kansio As String = ValitseTestiaineisto()
+        frmTpLahtoC.cmdSqlTpTulosteKuukausittain.PerformClick()
+        ' Three rows, under 128 bytes.
+        frmTpLahtoC.txtTilirunko.Text = Tilirunko(kansio, TestiRunko.Take(12).ToArray())
+        frmTpLahtoC.cmdSqlTpTulosteKuukausittain.PerformClick()
+
+        Assert.Equal({"*TULOSLASKELMA", "**Liikevaihto", "***Myynti", Nothing}, TPR.Skip(1).Take(4).Select(Function(r) r.teksti))
     End Sub
 
     <Fact>
@@ -96,6 +125,9 @@ Public Class RaporttiTestit
         frmTpLahtoC.txtYksiKpOsallaTeksti.Text = "Z"
         Assert.Equal({"Ei löytyneitä!"}, Viestit(Sub() frmTpLahtoC.cmdSqlTpTulosteYksiKpOsalla.PerformClick()))
         Assert.Equal(0, frmApuTilikarttaC.grd.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+
+        ' Style 1 with no tracking value selected.
+        Assert.Equal({"Ei löytyneitä!"}, Viestit(Sub() frmTpLahtoC.cmdSqlTpTulosteKustP.PerformClick()))
     End Sub
 
     <Fact>
@@ -108,6 +140,14 @@ Public Class RaporttiTestit
         Assert.Equal(gYrityksenNimi, rivit(0))
         Assert.Equal("Koko yrityksestä kuukausittain:", rivit(1))
         Assert.Contains(vbTab & vbTab & "Tilikauden voitto" & vbTab & vbTab & "230,00" & vbTab & vbTab & "208,00" & vbTab & vbTab, rivit)
+        Assert.Contains(vbTab & "TULOSLASKELMA" & vbTab & vbTab & vbTab, rivit)
+
+        ' Each copy uses the precision chosen at that time.
+        For Each tarkkuus As String In {"1000", "1"}
+            frmTpLahtoC.cboTarkkuus.SelectedItem = tarkkuus
+            Viestit(Sub() frmTpLahtoC.cmdLeikepoydalle.PerformClick())
+        Next
+        Assert.Contains(vbTab & vbTab & "Tilikauden voitto" & vbTab & vbTab & "   230" & vbTab & vbTab & "   208" & vbTab & vbTab, Clipboard.GetText().Split({vbCrLf}, StringSplitOptions.None))
     End Sub
 
 End Class

@@ -7,6 +7,14 @@ Public Class SaantoTestit
     Public Sub TiliehtoValistaJaListasta()
         Assert.Equal("Tilinumero >= '3000' AND Tilinumero <= '3999'", TiliehtoAlaTilista("3000", "3999"))
         Assert.Equal("(Tilinumero >= '3000' AND Tilinumero <= '3999') OR (Tilinumero >= '4100' AND Tilinumero <= '4100')", TiliehtoAlaTilista("3000-3999,4100", ""))
+        Assert.Equal(TiliehtoAlaTilista("3000-3999,4100", ""), TiliehtoAlaTilista("3000-3999, 4100", ""))
+    End Sub
+
+    <Fact>
+    Public Sub LyhytRunkoNeljaRiviaRunkoriviaKohden()
+        Dim kansio As String = Valmistele()
+        PalautaLyhytRunko(Tilirunko(kansio, TestiRunko.Take(8).ToArray()))
+        Assert.Equal({"*TULOSLASKELMA", "**Liikevaihto", Nothing}, TPR.Skip(1).Take(3).Select(Function(r) r.teksti))
     End Sub
 
     <Fact>
