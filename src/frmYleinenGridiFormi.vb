@@ -29,10 +29,10 @@ Public Class frmYleinenGridiFormi
     End Sub
 
     Private Sub ExceliinToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExceliinToolStripMenuItem.Click
-        ' Windows file names cannot contain ':', so colons are stripped from the timestamp.
-        ' Exports less than a second apart get the same name.
+        ' File names cannot contain ':' or '/', so colons and slashes are stripped from the
+        ' timestamp. Exports less than a second apart get the same name.
         Dim pvm As String = "" & Now
-        pvm = pvm.Replace(":", "")
+        pvm = pvm.Replace(":", "").Replace("/", "")
         gridi_Exceliin(Me.grd, gFirmanPolku & "~tilit" & pvm & ".xls", 0)
     End Sub
 
@@ -69,6 +69,7 @@ Public Class frmYleinenGridiFormi
             .Legends.Clear()
             .Series.Clear()
             .ChartAreas.Clear()
+            .Titles.Clear()
         End With
 
         ' Set static title for the chart 
@@ -150,7 +151,7 @@ Public Class frmYleinenGridiFormi
 
     Private Sub ExceliinOtsikotSamaanSaraanToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExceliinOtsikotSamaanSaraanToolStripMenuItem.Click
         Dim pvm As String = "" & Now
-        pvm = pvm.Replace(":", "")
+        pvm = pvm.Replace(":", "").Replace("/", "")
         gridi_Exceliin(Me.grd, gFirmanPolku & "~tilit" & pvm & ".xls", 2)
     End Sub
 End Class

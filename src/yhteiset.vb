@@ -140,7 +140,8 @@ L0:
     End Function
 
     ''' <summary>
-    ''' Only the company, period and column heading lines are copied, never row values.
+    ''' The company, period and column heading lines are copied when otsikot is set, then the
+    ''' row values, one line a grid row.
     ''' </summary>
     Sub gridi_Leikepoydalle(grd As DataGridView, otsikot As Boolean)
         Dim rivi As String = ""
@@ -155,6 +156,12 @@ L0:
             Next
             rivi = rivi & vbCrLf
         End If
+        For rr As Integer = 0 To grd.Rows.Count - 1
+            For i As Integer = 0 To grd.Columns.Count - 1
+                rivi = rivi & grd.Item(i, rr).Value & vbTab
+            Next
+            rivi = rivi & vbCrLf
+        Next
 
         'Talleta clipboardiin
         Clipboard.Clear()
@@ -166,8 +173,8 @@ L0:
         Dim kirjoitin As System.IO.StreamWriter
         Dim rivi As String
 
-        ' True appends, so an existing file keeps its old content. The text is written as UTF-16.
-        kirjoitin = My.Computer.FileSystem.OpenTextFileWriter(tsto, True, System.Text.Encoding.Unicode)
+        ' False overwrites an existing file of the same name. The text is written as UTF-16.
+        kirjoitin = My.Computer.FileSystem.OpenTextFileWriter(tsto, False, System.Text.Encoding.Unicode)
         rivi = ""
         rivi = ""
         rivi = rivi & gYrityksenNimi & vbTab

@@ -4,11 +4,13 @@ Imports EldaTor
 Public Class GridiTestit
 
     <Fact>
-    Public Sub KopioiLeikepoydalleYritysKausiJaOtsikot()
+    Public Sub KopioiLeikepoydalleYritysKausiOtsikotJaRivit()
         ValitseTestiaineisto()
         frmTpLahtoC.cmdSqlTpTulosteKuukausittain.PerformClick()
         frmApuTilikarttaC.KopioiLeikepöydälleToolStripMenuItem.PerformClick()
-        Assert.Equal(gYrityksenNimi & vbTab & vbCrLf & "tk2026" & vbTab & vbCrLf & "Tilinumero" & vbTab & "ALVtunnus" & vbTab & "Tilinnimi" & vbTab & "[Helmikuu]" & vbTab & "[Tammikuu]" & vbTab & vbCrLf, Clipboard.GetText())
+        Dim rivit As String() = Clipboard.GetText().Split({vbCrLf}, StringSplitOptions.None)
+        Assert.Equal({gYrityksenNimi & vbTab, "tk2026" & vbTab, "Tilinumero" & vbTab & "ALVtunnus" & vbTab & "Tilinnimi" & vbTab & "[Helmikuu]" & vbTab & "[Tammikuu]" & vbTab}, rivit.Take(3))
+        Assert.Equal("3000" & vbTab & "MYB24" & vbTab & "Myynti" & vbTab & vbTab & "-372" & vbTab, rivit(4))
     End Sub
 
     ' The monthly report, then an export menu item; the exported file and the files opened.
@@ -57,6 +59,8 @@ Public Class GridiTestit
         Assert.Equal({gYrityksenNimi, "tk2026", "  Tilikauden voitto  "}, kaavio.Chart1.Titles.Select(Function(t) t.Text))
         Assert.Equal({"[Helmikuu]", "[Tammikuu]"}, kaavio.Chart1.Series(0).Points.Select(Function(p) p.AxisLabel))
         Assert.Equal({230.0, 208.0}, kaavio.Chart1.Series(0).Points.Select(Function(p) p.YValues(0)))
+        frmTpC.GrafiikkaToolStripMenuItem.PerformClick()
+        Assert.Equal(3, kaavio.Chart1.Titles.Count)
 
         kaavio.cmdSulje.PerformClick()
         Assert.True(kaavio.IsDisposed)
