@@ -12,6 +12,7 @@ Public Class frmPaivakirjaValitse
     If frmTpLahtoC.lstPaivakirjat.Items.Count = 0 Then
 
       MsgBox("Ei päiväkirjoja tietokannassa " & frmTpLahtoC.txtTilikausitietokanta.Text)
+      Me.Close()
       Exit Sub
 
     End If

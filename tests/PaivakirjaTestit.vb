@@ -21,6 +21,7 @@ Public Class PaivakirjaTestit
         Dim kansio As String = Valmistele()
         frmTpLahtoC.txtTilikausitietokanta.Text = Tietokanta(kansio, "CREATE TABLE Tilikartta (Tilinumero TEXT);")
         Assert.Equal({"Ei päiväkirjoja tietokannassa " & kansio & "tk2026.db"}, Viestit(Sub() frmTpLahtoC.cmdPaivakirja.PerformClick()))
+        Assert.False(EldaTor.My.MyProject.Forms.frmPaivakirjaValitse.Visible)
         EldaTor.My.MyProject.Forms.frmPaivakirjaValitse.Close()
     End Sub
 
