@@ -266,10 +266,13 @@ v_virhe:
                                     mtbox.Text = arvo
                                 ElseIf TypeOf (f.Controls.Item(i)) Is ComboBox Then
                                     mcbo = CType(f.Controls.Item(i), ComboBox)
-                                    ' There is no local Try here. An index outside the item
-                                    ' list goes to the outer Catch, which stops reading the
-                                    ' remaining lines.
-                                    mcbo.SelectedIndex = CInt(Val(arvo))
+                                    ' An invalid stored index clears the selection instead
+                                    ' of aborting the restore.
+                                    Try
+                                        mcbo.SelectedIndex = CInt(Val(arvo))
+                                    Catch
+                                        mcbo.SelectedIndex = -1
+                                    End Try
                                 ElseIf TypeOf (f.Controls.Item(i)) Is Label Then
                                     mlabel = CType(f.Controls.Item(i), Label)
                                     mlabel.Text = arvo
@@ -292,7 +295,12 @@ v_virhe:
                                                 ' gives 7.
                                                 mi1 = CInt(Val(kentta.Substring(f.Controls.Item(i).Name.Length + 13)))
                                                 If arvo = "True" Then mbool = True Else mbool = False
-                                                mlist.SetSelected(mi1, mbool)
+                                                ' A selection for an item that no longer exists is
+                                                ' ignored.
+                                                Try
+                                                    mlist.SetSelected(mi1, mbool)
+                                                Catch
+                                                End Try
                                             End If
                                         End If
                                     End If
