@@ -8,13 +8,13 @@ Imports System.Runtime.InteropServices
 Module EuroYht
 
     Private Declare Function ShellExecute Lib "shell32.dll" Alias _
-            "ShellExecuteA" (ByVal hwnd As Long, _
+            "ShellExecuteA" (ByVal hwnd As IntPtr, _
             ByVal lpOperation As String, ByVal lpFile As String, _
             ByVal lpParameters As String, ByVal lpDirectory As String, _
-            ByVal nShowCmd As Long) As Long
+            ByVal nShowCmd As Integer) As IntPtr
 
 
-    Private Declare Function GetDesktopWindow Lib "user32" () As Long
+    Private Declare Function GetDesktopWindow Lib "user32" () As IntPtr
 
     ''' <summary>
     ''' Opens DocName with its associated program through the shell "Open" verb.
