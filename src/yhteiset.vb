@@ -121,7 +121,7 @@ Module yhteiset
         Dim kjono As String = ""
         If monesko > 0 Then
             For i = 1 To monesko + 1
-                mer = Asc(erotin)
+                mer = erotin
                 kjono = kjono & mer
             Next
             ' The leading erotin makes the first skip land on the start of field 1.

@@ -22,6 +22,7 @@ Public Class SaantoTestit
         Assert.Equal(2, TahtienMaara("**Tulot"))
         Assert.Equal(0, TahtienMaara(""))
         Assert.Equal("Myynti 1   100", ilmanTahtia("**Myynti #1    100"))
+        Assert.Equal("c", fe_etsiSana("a;b;c", 3, ";"))
     End Sub
 
     <Fact>
