@@ -10,8 +10,12 @@ Public Class Form3
         ' dt is rebound to the table created inside ds, replacing the initializer's table.
         dt = ds.Tables.Add("dtxmlshow")
 
-        ' The file path is fixed, so a missing file makes ReadXml throw.
-        ds.ReadXml("c:\tiliote\Nordea_Lannenex_XML-tiliote(14-09-16).NDA")
+        ' The file path is fixed, so a missing file makes ReadXml throw. Records named otherwise
+        ' go to tables inferred from the file, and the first table holding rows is shown.
+        ds.ReadXml("c:\tiliote\Nordea_Lannenex_XML-tiliote(14-09-16).NDA", XmlReadMode.InferSchema)
+        For Each taulu As DataTable In ds.Tables
+            If dt.Rows.Count = 0 Then dt = taulu
+        Next
 
         Me.grd.DataSource = dt.DefaultView
         Me.grd.SelectionMode = DataGridViewSelectionMode.FullRowSelect

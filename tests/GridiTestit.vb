@@ -139,4 +139,15 @@ Public Class GridiTestit
         Assert.Equal({"A2"}, frmTpLahtoC.lstKustannuspaikat.SelectedItems.Cast(Of String))
     End Sub
 
+    <Fact>
+    Public Sub TilioteLomakkeelleTiedostonOmillaNimilla()
+        ' Form3 reads its fixed Windows path; here it names a folder under the current one.
+        Directory.CreateDirectory("c:/tiliote")
+        File.WriteAllText("c:/tiliote/Nordea_Lannenex_XML-tiliote(14-09-16).NDA", "<Tiliote><Tapahtuma><Pvm>2016-09-14</Pvm><Summa>12,50</Summa></Tapahtuma><Tapahtuma><Pvm>2016-09-15</Pvm><Summa>-3,00</Summa></Tapahtuma></Tiliote>")
+        Dim tiliote As New Form3
+        tiliote.Show()
+        Assert.Equal({"12,50", "-3,00"}, tiliote.grd.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells("Summa").Value)))
+        tiliote.Close()
+    End Sub
+
 End Class
