@@ -541,7 +541,6 @@ L0:
         Dim myDataAdapter, alvAdapter As OleDbDataAdapter
         Dim alvDataSet As DataSet
         Dim myConnection, alvConnection As OleDbConnection
-        Dim ekaRivi As Boolean
         Dim n As Integer
         Dim tulostusTapa As String
         Dim lkm As Long
@@ -580,7 +579,6 @@ L0:
                 rivi = ""
                 lkm = -1
                 riviNro = 0
-                ekaRivi = True
                 ReDim TPR(400)
                 Do
                     riviNro = riviNro + 1
