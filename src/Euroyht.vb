@@ -64,7 +64,6 @@ Module EuroYht
             mrk = Mid(lukuMerkkijono, k, 1)
             Select Case mrk
                 Case " "
-                    je = je
                 Case ".", ","
                     ' i falls to 0 only at the last separator, so only that one is written as
                     ' ".".
@@ -232,7 +231,6 @@ v_virhe:
         Dim op As StreamReader
         Dim os As String
         Dim oi As Integer
-        Dim mL As Long
         Dim mtbox As TextBox
         Dim mcbo As ComboBox
         Dim mlabel As Label
@@ -245,7 +243,6 @@ v_virhe:
 
         op = New StreamReader(td)
         Try
-            mL = -1
             i = 0
             Do While Not op.EndOfStream
                 i = i + 1
@@ -426,7 +423,7 @@ v_virhe:
     ''' of "-" is not checked, so "1-2" passes. Empty text returns the Boolean default, False.
     ''' </summary>
     Function fe_vainNumeroitaTaiMiinus(a As String) As Boolean
-        Dim b, c As String
+        Dim c As String
         Dim i As Integer
 
         For i = 0 To a.Length - 1
@@ -448,7 +445,7 @@ v_virhe:
     ''' False because the result is never assigned.
     ''' </summary>
     Function fe_vainNumeroita(a As String) As Boolean
-        Dim b, c As String
+        Dim c As String
         Dim i As Integer
 
         For i = 0 To a.Length - 1
