@@ -63,7 +63,6 @@ Module yhteiset
         Dim asc As Integer
         Dim txt As String = ""
         asc = 0
-        Dim kid As String = ""
         Dim utfmerkisto As String = ""
         Dim temp As String = gAppPath & "~unicode.tmp"
         If Not System.IO.File.Exists(tsto) Then
@@ -77,7 +76,6 @@ Module yhteiset
                         Catch
                             Exit Do
                         End Try
-                        kid = Chr(asc)
                         utfmerkisto = utfmerkisto & ChrW(asc)
                     Loop
                     sk.Write(System.Text.Encoding.Unicode.GetPreamble())
@@ -116,13 +114,11 @@ Module yhteiset
         Dim x As Long
         Dim pos As Long
         Dim i As Integer
-        Dim mer As String = ""
         Dim kk As String
         Dim kjono As String = ""
         If monesko > 0 Then
             For i = 1 To monesko + 1
-                mer = erotin
-                kjono = kjono & mer
+                kjono = kjono & erotin
             Next
             ' The leading erotin makes the first skip land on the start of field 1.
             kk = erotin & rivi & kjono
@@ -145,7 +141,6 @@ L0:
     ''' </summary>
     Sub gridi_Leikepoydalle(grd As DataGridView, otsikot As Boolean)
         Dim rivi As String = ""
-        rivi = ""
         If otsikot Then
             rivi = rivi & gYrityksenNimi & vbTab
             rivi = rivi & vbCrLf
@@ -175,7 +170,6 @@ L0:
 
         ' False overwrites an existing file of the same name. The text is written as UTF-16.
         kirjoitin = My.Computer.FileSystem.OpenTextFileWriter(tsto, False, System.Text.Encoding.Unicode)
-        rivi = ""
         rivi = ""
         rivi = rivi & gYrityksenNimi & vbTab
         kirjoitin.WriteLine(rivi)
@@ -285,7 +279,6 @@ L0:
 
     End Function
     Dim cj As Integer
-    Dim ck As String
     ''' <summary>
     ''' Returns the 1-based position of the last occurrence, or 0. Example: ("a.b.c", ".") gives 4.
     ''' </summary>
