@@ -3,7 +3,7 @@ Module Tilirnko
     Private i As Integer
     Private taht As Integer
     Private ii As Integer
-    Private erotin As String
+    Private tahdetonTeksti As String
     Private kall As Long
     Private TulostusTiedostoL As String
 
@@ -57,7 +57,7 @@ Module Tilirnko
         ' findings.
         If kall > 0 Then
             MsgBox("Virheitä tilirungon määrittelyssä. Paina OK, niin näet selostuksen pulmista.")
-            Dim vaste As Long = EuroYht.StartExe("NOTEPAD", TulostusTiedostoL)
+            EuroYht.StartExe("NOTEPAD", TulostusTiedostoL)
         End If
 
     End Sub
@@ -79,32 +79,32 @@ Module Tilirnko
 
     End Function
     Function ilmanTahtia(ByVal teksti As String) As String
-        Dim toka As String
-        Dim toiseksi As String
-        Dim erimaara As String
+        Dim alkuosa As String
+        Dim loppuosa As String
+        Dim kohta As String
 
         ii = 1
         Do While Mid(teksti, ii, 1) = "*"
             ii = ii + 1
         Loop
 
-        erotin = Right(teksti, Len(teksti) - ii + 1)
+        tahdetonTeksti = Right(teksti, Len(teksti) - ii + 1)
 
         tteksti = ""
-        Dim il As Integer = Len(erotin)
+        Dim il As Integer = Len(tahdetonTeksti)
         For ii = 1 To il
-            If Mid(erotin, ii, 1) <> "#" Then
-                tteksti = tteksti & Mid(erotin, ii, 1)
+            If Mid(tahdetonTeksti, ii, 1) <> "#" Then
+                tteksti = tteksti & Mid(tahdetonTeksti, ii, 1)
             End If
         Next
 
         ' The text is trimmed around the first triple space so that exactly three remain. For
         ' example, "**Myynti #1    100" becomes "Myynti 1   100".
         If InStr(tteksti, "   ") > 0 Then
-            erimaara = InStr(tteksti, "   ") + 1
-            toka = Trim(Left(tteksti, erimaara))
-            toiseksi = Trim(Mid(tteksti, erimaara))
-            tteksti = toka & "   " & toiseksi
+            kohta = InStr(tteksti, "   ") + 1
+            alkuosa = Trim(Left(tteksti, kohta))
+            loppuosa = Trim(Mid(tteksti, kohta))
+            tteksti = alkuosa & "   " & loppuosa
         End If
 
         ilmanTahtia = tteksti
