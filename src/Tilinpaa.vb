@@ -740,8 +740,8 @@ L0:
     ' Tilien saldokyselyn luonti valittujen päiväkirjojen ja tulostustyylin mukaan
     Public Function sql_lause_tilikartta(ByVal tyyli As Long) As String
 
-        Dim alkusql, loppusql, SqlAsiakas As String
-        Dim mTilirunko As String
+        Dim alkusql, kentanOsa, kentanOsaEhto As String
+        Dim seurantaKohde As String
         Dim debetSql, kreditSql As String
         Dim summaSarake, filtteri, seurantaEhto As String
         Dim n As Integer
@@ -763,9 +763,9 @@ L0:
         If Len(sql_lause_tilikartta) >= 7 Then sql_lause_tilikartta = Left(sql_lause_tilikartta, Len(sql_lause_tilikartta) - 7)
 
         ' Seurantakohteiden lausekkeet
-        loppusql = "Mid('' & " & frmTpLahtoC.cboYksiKpOsallaKentta.SelectedItem & ", " & sqlNumero(frmTpLahtoC.txtYksiKpOsallaMonennestako.Text) & ", " & Len(frmTpLahtoC.txtYksiKpOsallaTeksti.Text) & ")"
-        SqlAsiakas = "Mid('' & " & frmTpLahtoC.cboYksiKpOsallaKentta.SelectedItem & ", " & sqlNumero(frmTpLahtoC.txtYksiKpOsallaMonennestako.Text) & ", " & Len(frmTpLahtoC.txtYksiKpOsallaTeksti.Text) & ") = " & sqlMerkkijono(frmTpLahtoC.txtYksiKpOsallaTeksti.Text)
-        mTilirunko = "Mid('' & " & frmTpLahtoC.cboSeurantaKentta.SelectedItem & ", " & sqlNumero(frmTpLahtoC.txtSeurantaMerkista.Text) & ", " & sqlNumero(frmTpLahtoC.txtSeurantaMerkkia.Text) & ")"
+        kentanOsa = "Mid('' & " & frmTpLahtoC.cboYksiKpOsallaKentta.SelectedItem & ", " & sqlNumero(frmTpLahtoC.txtYksiKpOsallaMonennestako.Text) & ", " & Len(frmTpLahtoC.txtYksiKpOsallaTeksti.Text) & ")"
+        kentanOsaEhto = "Mid('' & " & frmTpLahtoC.cboYksiKpOsallaKentta.SelectedItem & ", " & sqlNumero(frmTpLahtoC.txtYksiKpOsallaMonennestako.Text) & ", " & Len(frmTpLahtoC.txtYksiKpOsallaTeksti.Text) & ") = " & sqlMerkkijono(frmTpLahtoC.txtYksiKpOsallaTeksti.Text)
+        seurantaKohde = "Mid('' & " & frmTpLahtoC.cboSeurantaKentta.SelectedItem & ", " & sqlNumero(frmTpLahtoC.txtSeurantaMerkista.Text) & ", " & sqlNumero(frmTpLahtoC.txtSeurantaMerkkia.Text) & ")"
         Select Case tyyli
             Case 1
                 '-------------------------------------------------------------------------------------------------------------------------------
@@ -832,8 +832,8 @@ L0:
                 '-------------------------------------------------------------------------------------------------------------------------------
                 ' Saldot koko yrityksestä kentän osan mukaan rajattuna, kentän osa sarakkeina
                 '-------------------------------------------------------------------------------------------------------------------------------
-                debetSql = "SELECT Tilinumero, ALVtunnus, Tilinnimi, " & loppusql & " AS Kpr, Sum(Summa) AS Dyht, Max(0) AS Kyht FROM Tilikartta INNER JOIN (" & sql_lause_tilikartta & " ) a ON Tilikartta.Tilinumero = a.Debet WHERE " & SqlAsiakas & " GROUP BY Tilinumero, ALVtunnus, Tilinnimi, " & loppusql & " ORDER BY Tilinumero"
-                kreditSql = "SELECT Tilinumero, ALVtunnus, Tilinnimi, " & loppusql & " AS Kpr, Max(0) AS Dyht, Sum(Summa) AS Kyht FROM Tilikartta INNER JOIN (" & sql_lause_tilikartta & " ) b ON Tilikartta.Tilinumero = b.Kredit WHERE " & SqlAsiakas & " GROUP BY Tilinumero, ALVtunnus, Tilinnimi, " & loppusql & " ORDER BY Tilinumero"
+                debetSql = "SELECT Tilinumero, ALVtunnus, Tilinnimi, " & kentanOsa & " AS Kpr, Sum(Summa) AS Dyht, Max(0) AS Kyht FROM Tilikartta INNER JOIN (" & sql_lause_tilikartta & " ) a ON Tilikartta.Tilinumero = a.Debet WHERE " & kentanOsaEhto & " GROUP BY Tilinumero, ALVtunnus, Tilinnimi, " & kentanOsa & " ORDER BY Tilinumero"
+                kreditSql = "SELECT Tilinumero, ALVtunnus, Tilinnimi, " & kentanOsa & " AS Kpr, Max(0) AS Dyht, Sum(Summa) AS Kyht FROM Tilikartta INNER JOIN (" & sql_lause_tilikartta & " ) b ON Tilikartta.Tilinumero = b.Kredit WHERE " & kentanOsaEhto & " GROUP BY Tilinumero, ALVtunnus, Tilinnimi, " & kentanOsa & " ORDER BY Tilinumero"
                 sql_lause_tilikartta = "SELECT Tilinumero, ALVtunnus, Tilinnimi, Kpr, Sum(Dyht) AS DebetYht, Sum(Kyht) AS KreditYht FROM (" & debetSql & " UNION " & kreditSql & ") GROUP BY Tilinumero, ALVtunnus, Tilinnimi, Kpr"
                 alkusql = "SELECT Tilinumero, ALVtunnus, Tilinnimi, Kpr, DebetYht-KreditYht AS Saldo FROM (" & sql_lause_tilikartta & ")"
                 sql_lause_tilikartta = "TRANSFORM (INT(Sum(Saldo)*100))/100 SELECT Tilinumero, ALVtunnus, Tilinnimi FROM (" & alkusql & ") GROUP BY Tilinumero, ALVtunnus, Tilinnimi PIVOT Kpr"
@@ -844,8 +844,8 @@ L0:
                 '-------------------------------------------------------------------------------------------------------------------------------
                 ' Saldot koko yrityksestä seurantakohteittain sarakkeina
                 '-------------------------------------------------------------------------------------------------------------------------------
-                debetSql = "SELECT Tilinumero, ALVtunnus, Tilinnimi, " & mTilirunko & " AS Kps, Sum(Summa) AS Dyht, Max(0) AS Kyht FROM Tilikartta INNER JOIN (" & sql_lause_tilikartta & " ) a ON Tilikartta.Tilinumero = a.Debet WHERE Trim('' & " & mTilirunko & " <> '') GROUP BY Tilinumero, ALVtunnus, Tilinnimi, " & mTilirunko & " ORDER BY Tilinumero"
-                kreditSql = "SELECT Tilinumero, ALVtunnus, Tilinnimi, " & mTilirunko & " AS Kps, Max(0) AS Dyht, Sum(Summa) AS Kyht FROM Tilikartta INNER JOIN (" & sql_lause_tilikartta & " ) b ON Tilikartta.Tilinumero = b.Kredit WHERE Trim('' & " & mTilirunko & " <> '') GROUP BY Tilinumero, ALVtunnus, Tilinnimi, " & mTilirunko & " ORDER BY Tilinumero"
+                debetSql = "SELECT Tilinumero, ALVtunnus, Tilinnimi, " & seurantaKohde & " AS Kps, Sum(Summa) AS Dyht, Max(0) AS Kyht FROM Tilikartta INNER JOIN (" & sql_lause_tilikartta & " ) a ON Tilikartta.Tilinumero = a.Debet WHERE Trim('' & " & seurantaKohde & " <> '') GROUP BY Tilinumero, ALVtunnus, Tilinnimi, " & seurantaKohde & " ORDER BY Tilinumero"
+                kreditSql = "SELECT Tilinumero, ALVtunnus, Tilinnimi, " & seurantaKohde & " AS Kps, Max(0) AS Dyht, Sum(Summa) AS Kyht FROM Tilikartta INNER JOIN (" & sql_lause_tilikartta & " ) b ON Tilikartta.Tilinumero = b.Kredit WHERE Trim('' & " & seurantaKohde & " <> '') GROUP BY Tilinumero, ALVtunnus, Tilinnimi, " & seurantaKohde & " ORDER BY Tilinumero"
                 sql_lause_tilikartta = "SELECT Tilinumero, ALVtunnus, Tilinnimi, Kps, Sum(Dyht) AS DebetYht, Sum(Kyht) AS KreditYht FROM (" & debetSql & " UNION " & kreditSql & ") GROUP BY Tilinumero, ALVtunnus, Tilinnimi, Kps"
                 alkusql = "SELECT Tilinumero, ALVtunnus, Tilinnimi, Kps, DebetYht-KreditYht AS Saldo FROM (" & sql_lause_tilikartta & ")"
                 sql_lause_tilikartta = "TRANSFORM (INT(Sum(Saldo)*100))/100 SELECT Tilinumero, ALVtunnus, Tilinnimi FROM (" & alkusql & ") GROUP BY Tilinumero, ALVtunnus, Tilinnimi PIVOT Kps"
@@ -856,11 +856,11 @@ L0:
                 '-------------------------------------------------------------------------------------------------------------------------------
                 ' Saldot seurantakohteesta seurantakohteittain
                 '-------------------------------------------------------------------------------------------------------------------------------
-                mTilirunko = "Mid(" & frmTpLahtoC.cboSSkps.Text & ", " & sqlNumero(frmTpLahtoC.txtSSkpsMonennestako.Text) & ", " & sqlNumero(frmTpLahtoC.txtSSkpsMontako.Text) & ")"
+                seurantaKohde = "Mid(" & frmTpLahtoC.cboSSkps.Text & ", " & sqlNumero(frmTpLahtoC.txtSSkpsMonennestako.Text) & ", " & sqlNumero(frmTpLahtoC.txtSSkpsMontako.Text) & ")"
                 seurantaEhto = "Mid(" & frmTpLahtoC.cboSSseukoh.Text & ", " & sqlNumero(frmTpLahtoC.txtSSseukohMonennestako.Text) & ", " & frmTpLahtoC.txtSSseukohTeksti.Text.Length & ") = " & sqlMerkkijono(frmTpLahtoC.txtSSseukohTeksti.Text)
 
-                debetSql = "SELECT Tilinumero, ALVtunnus, Tilinnimi, " & mTilirunko & " AS Kps, Sum(Summa) AS Dyht, Max(0) AS Kyht FROM Tilikartta INNER JOIN (" & sql_lause_tilikartta & " ) a ON Tilikartta.Tilinumero = a.Debet WHERE Trim('' & " & mTilirunko & " <> '') AND " & seurantaEhto & " GROUP BY Tilinumero, ALVtunnus, Tilinnimi, " & mTilirunko & " ORDER BY Tilinumero"
-                kreditSql = "SELECT Tilinumero, ALVtunnus, Tilinnimi, " & mTilirunko & " AS Kps, Max(0) AS Dyht, Sum(Summa) AS Kyht FROM Tilikartta INNER JOIN (" & sql_lause_tilikartta & " ) b ON Tilikartta.Tilinumero = b.Kredit WHERE Trim('' & " & mTilirunko & " <> '') AND " & seurantaEhto & "GROUP BY Tilinumero, ALVtunnus, Tilinnimi, " & mTilirunko & " ORDER BY Tilinumero"
+                debetSql = "SELECT Tilinumero, ALVtunnus, Tilinnimi, " & seurantaKohde & " AS Kps, Sum(Summa) AS Dyht, Max(0) AS Kyht FROM Tilikartta INNER JOIN (" & sql_lause_tilikartta & " ) a ON Tilikartta.Tilinumero = a.Debet WHERE Trim('' & " & seurantaKohde & " <> '') AND " & seurantaEhto & " GROUP BY Tilinumero, ALVtunnus, Tilinnimi, " & seurantaKohde & " ORDER BY Tilinumero"
+                kreditSql = "SELECT Tilinumero, ALVtunnus, Tilinnimi, " & seurantaKohde & " AS Kps, Max(0) AS Dyht, Sum(Summa) AS Kyht FROM Tilikartta INNER JOIN (" & sql_lause_tilikartta & " ) b ON Tilikartta.Tilinumero = b.Kredit WHERE Trim('' & " & seurantaKohde & " <> '') AND " & seurantaEhto & "GROUP BY Tilinumero, ALVtunnus, Tilinnimi, " & seurantaKohde & " ORDER BY Tilinumero"
                 sql_lause_tilikartta = "SELECT Tilinumero, ALVtunnus, Tilinnimi, Kps, Sum(Dyht) AS DebetYht, Sum(Kyht) AS KreditYht FROM (" & debetSql & " UNION " & kreditSql & ") GROUP BY Tilinumero, ALVtunnus, Tilinnimi, Kps ORDER BY Kps "
                 alkusql = "SELECT Tilinumero, ALVtunnus, Tilinnimi, Kps, DebetYht-KreditYht AS Saldo FROM (" & sql_lause_tilikartta & ")"
                 sql_lause_tilikartta = "TRANSFORM (INT(Sum(Saldo)*100))/100 SELECT Tilinumero, ALVtunnus, Tilinnimi FROM (" & alkusql & ") GROUP BY Tilinumero, ALVtunnus, Tilinnimi PIVOT Kps"
