@@ -872,14 +872,11 @@ L0:
 
     ' Lasketaan TPRluvut-taulukkoon yhden kauden luvut alkaen sarakkeesta ekaSara
     Public Sub sql_LaskeTpLuvutMoneenSaraan(ByVal myDataSet As DataSet, ByVal sqlTka As String, ByVal maxRiveja As Integer, ByVal maxTahtia As Integer, ByVal ekaSara As Integer, ByVal ekaKuu As Integer, ByVal vikaKuu As Integer, ByVal tyyli As Long)
-        Dim myConnection As OleDbConnection
-        Dim jatkoa As String
-        Dim kaytettavaSQLtila As String
         Dim SummiRivit() As DataRow
         Dim I As Long
         Static Voittosaldo As Double
         Static rivinum As Integer
-        Static nollausSarake As Integer
+        Static nollausRivi As Integer
         Static tasoSarake As Integer
         Static Voittotekstari As String
         Static Laskurivi As Double
@@ -888,11 +885,7 @@ L0:
         Static SummiRivienMaara As Integer
         Static saldoTase As Double
         Static pieninTili, suurinTili As String
-        Static alaTaso, ero, samuus As Integer
-
-        jatkoa = "Tilikartta"
-        myConnection = New OleDbConnection(connString)
-        kaytettavaSQLtila = sqlTka
+        Static alaTaso, ero, nousu As Integer
 
         Voittosaldo = 0
         ' Keywords in kerroin are compared exactly, so surrounding spaces are trimmed on every TPR
@@ -901,7 +894,7 @@ L0:
             TPR(n).kerroin = Trim("" & TPR(n).kerroin)
         Next n
 
-        nollausSarake = 1
+        nollausRivi = 1
 
         ' Käydään rungon rivit läpi ja lasketaan luvut oikeaan sarakkeeseen
         For rivinum = 1 To maxRiveja
@@ -923,12 +916,12 @@ L0:
             End If
 
             ' Joka kerta kun kerroin on nollaus sen rivinumero talteen
-            If TPR(rivinum).kerroin = "nollaus" Then nollausSarake = rivinum
+            If TPR(rivinum).kerroin = "nollaus" Then nollausRivi = rivinum
 
             ' Summarivi: lasketaan rivit edellisestä nollauksesta alkaen
-            If (TPR(rivinum).kerroin = "summa" Or TPR(rivinum).kerroin = "vertailusumma") And rivinum > nollausSarake Then
+            If (TPR(rivinum).kerroin = "summa" Or TPR(rivinum).kerroin = "vertailusumma") And rivinum > nollausRivi Then
                 Laskurivi = 0
-                For rj = nollausSarake To rivinum - 1
+                For rj = nollausRivi To rivinum - 1
                     Select Case TPR(rj).kerroin
                         Case "summa", "vertailusumma", "lohko alkaa", "lohko päättyy"
                         Case Else
@@ -946,9 +939,9 @@ L0:
 
 
             ' Voitto/tappio-rivi: lasketaan rivit edellisestä nollauksesta alkaen
-            If TPR(rivinum).kerroin = "laske voitto/tappio" And rivinum > nollausSarake Then
+            If TPR(rivinum).kerroin = "laske voitto/tappio" And rivinum > nollausRivi Then
                 Laskurivi = 0
-                For rj = nollausSarake To rivinum - 1
+                For rj = nollausRivi To rivinum - 1
                     Select Case TPR(rj).kerroin
                         Case "summa", "vertailusumma", "lohko alkaa", "lohko päättyy"
                         Case Else
@@ -972,7 +965,7 @@ L0:
                     pieninTili = TPR(rivinum).pieninTili
                     suurinTili = TPR(rivinum).suurinTili
 
-                    SummiRivit = myDataSet.Tables(kaytettavaSQLtila).Select(TiliehtoAlaTilista(pieninTili, suurinTili))
+                    SummiRivit = myDataSet.Tables(sqlTka).Select(TiliehtoAlaTilista(pieninTili, suurinTili))
 
                     If SummiRivit.Count = 0 Then
                         SummiRivienMaara = 0
@@ -1027,19 +1020,19 @@ L0:
                             ' right of the previous. Going from level 4 back to level 2 gives ero
                             ' 2: subtotals in the row's column+1 and column+2.
                             ero = tasoSarake - alaTaso
-                            For samuus = 0 To ero - 1
+                            For nousu = 0 To ero - 1
                                 rj = rivinum
                                 Laskurivi = 0
                                 ' Walking upward, values in the lower column are summed until a
                                 ' row already holds a value in the subtotal column, which marks an
                                 ' earlier subtotal. Row 1 is never added.
-                                While TPRluvut(rj, ekaSara - tasoSarake + maxTahtia + 1 + samuus) = "" And rj > 1
-                                    Laskurivi = Laskurivi + yleisVal(TPRluvut(rj, ekaSara + maxTahtia - tasoSarake + samuus))
+                                While TPRluvut(rj, ekaSara - tasoSarake + maxTahtia + 1 + nousu) = "" And rj > 1
+                                    Laskurivi = Laskurivi + yleisVal(TPRluvut(rj, ekaSara + maxTahtia - tasoSarake + nousu))
                                     rj = rj - 1
                                 End While
                                 Tekstari = Format(Laskurivi, "### ### ##0.00")
-                                TPRluvut(rivinum, ekaSara - tasoSarake + maxTahtia + 1 + samuus) = Tekstari
-                            Next samuus
+                                TPRluvut(rivinum, ekaSara - tasoSarake + maxTahtia + 1 + nousu) = Tekstari
+                            Next nousu
                         End If
                     End If
                 End If
