@@ -57,7 +57,6 @@ Module Tilinpaa
     ' Tase- ja tuloslaskelmaerittely leikepöydälle sarkaimin eroteltuna
     Public Sub TpJohdonLuvutLeikeTab(ByVal maxRiveja As Integer, ByVal maxTahtia As Integer, ByVal kausia As Integer)
         Dim otsikko As String
-        Dim yhteensa As String
         Static tarkkuus As Double = 0
         Static taseLohkoja As Integer
         Static teksti As String
@@ -156,8 +155,7 @@ Module Tilinpaa
                                 For kausi = 1 To TahtienMaara(TPR(k).teksti)
                                     teksti = teksti & vbTab
                                 Next kausi
-                                yhteensa = "yhteensä"
-                                teksti = teksti & ilmanTahtia(TPR(k).teksti) & " " & yhteensa & vbTab
+                                teksti = teksti & ilmanTahtia(TPR(k).teksti) & " yhteensä" & vbTab
                                 For kausi = TahtienMaara(TPR(k).teksti) + 1 To maxTahtia
                                     teksti = teksti & vbTab
                                 Next kausi
@@ -240,7 +238,6 @@ Module Tilinpaa
         maxRiveja = 400
         taseAlkanut = False
         kirjoittaja.WriteLine(merkisto_MerkkijonoUnicodestaANSIksi(gYrityksenNimi))
-        Dim yhteensa As String
         Dim uusiRivi As DataRow
         Dim kentat() As String
         Dim kentta, alaSarake As Integer
@@ -315,8 +312,7 @@ Module Tilinpaa
                                 For kausi = 1 To TahtienMaara(TPR(k).teksti)
                                     teksti = teksti & vbTab
                                 Next kausi
-                                yhteensa = "yhteensä"
-                                teksti = teksti & ilmanTahtia(TPR(k).teksti) & " " & yhteensa & vbTab
+                                teksti = teksti & ilmanTahtia(TPR(k).teksti) & " yhteensä" & vbTab
                                 For kausi = TahtienMaara(TPR(k).teksti) + 1 To maxTahtia
                                     teksti = teksti & vbTab
                                 Next kausi
@@ -502,9 +498,7 @@ Module Tilinpaa
         Static riviNro As Integer
         Static luettu As String
         ReDim TPR(400)
-        Dim lkm As Long
         Dim lukija As New StreamReader(runko)
-        lkm = -1
         riviNro = 0
         gTilirungonNimi = LCase(runko)
         ' Each record is four lines: text, lowest account, highest account, kerroin. A line "null"
@@ -543,7 +537,6 @@ L0:
         Dim myConnection, alvConnection As OleDbConnection
         Dim n As Integer
         Dim tulostusTapa As String
-        Dim lkm As Long
         Dim lukija As StreamReader
         Dim rivi As String
         Dim sarake, gridiRivi As Integer
@@ -577,7 +570,6 @@ L0:
                 merkisto_LueANSItiedostoUnicodeTiedostoksi(tilirunko)
                 lukija = New StreamReader(gAppPath & "~unicode.tmp")
                 rivi = ""
-                lkm = -1
                 riviNro = 0
                 ReDim TPR(400)
                 Do
