@@ -15,7 +15,7 @@ Public Class frmGrafiikka
     End Sub
 
     ' =====================================
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles cmdSulje.Click
+    Private Sub cmdSulje_Click(sender As Object, e As EventArgs) Handles cmdSulje.Click
 
         Me.Close()
 
