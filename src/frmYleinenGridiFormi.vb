@@ -5,7 +5,7 @@ Public Class frmYleinenGridiFormi
     Private Sub frmYleinenGridiFormi_GotFocus(sender As Object, e As EventArgs) Handles Me.GotFocus
     End Sub
 
-    Private Sub frmApuTilikartta_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
+    Private Sub frmYleinenGridiFormi_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
         formit_SovitaGridiFormiin(Me.grd, Me)
     End Sub
 
@@ -25,7 +25,7 @@ Public Class frmYleinenGridiFormi
         gridi_Leikepoydalle(Me.grd, True)
     End Sub
 
-    Private Sub frmApuTilikartta_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmYleinenGridiFormi_Load(sender As Object, e As EventArgs) Handles MyBase.Load
     End Sub
 
     Private Sub ExceliinToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExceliinToolStripMenuItem.Click
@@ -60,7 +60,7 @@ Public Class frmYleinenGridiFormi
     Private Sub GrafiikkaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GrafiikkaToolStripMenuItem.Click
         ' Stays 0 when the first character is not a digit from 1 to 9, and then every plotted
         ' value becomes 0.
-        Dim elyy As Integer
+        Dim etumerkki As Integer
 
         ' Clear the legends, series and chart areas of the chart 
         With frmGrafiikka.Chart1
@@ -76,44 +76,42 @@ Public Class frmYleinenGridiFormi
         frmGrafiikka.Chart1.Titles.Add(gYrityksenNimi)
         frmGrafiikka.Chart1.Titles.Add(gTilikaudenNimi)
 
-        Dim ContainerCode As String = ""
+        Dim riviOtsikko As String = ""
         If Me.Tag = "frmTpC" Then
             ' Columns 0 to gMaxTahtia form the label, and the data columns start right after them.
             For i = 0 To gMaxTahtia
-                ContainerCode = ContainerCode & grd(i, grd.CurrentRow().Index).Value & " "
+                riviOtsikko = riviOtsikko & grd(i, grd.CurrentRow().Index).Value & " "
             Next
         ElseIf Me.Tag = "frmApuTilikarttaC" Then
             ' Only columns 0 and 2 form the label. Column 2 is also the first plotted point.
             For i = 0 To 2 Step 2
-                ContainerCode = ContainerCode & grd(i, grd.CurrentRow().Index).Value & " "
+                riviOtsikko = riviOtsikko & grd(i, grd.CurrentRow().Index).Value & " "
             Next
 
             Dim tilinAlku As String
             ' Val reads only the first character, so an empty first cell gives " " and 0.
-            tilinAlku = Val(ContainerCode.Substring(0, 1))
+            tilinAlku = Val(riviOtsikko.Substring(0, 1))
 
-            Dim SelectDecides As String
-            SelectDecides = tilinAlku
             ' Classes 2 and 3 are negated and the rest keep their sign, so a stored -500 in class
             ' 3 plots as 500.
-            Select Case SelectDecides
+            Select Case tilinAlku
 
                 Case 3                 ' "*** + " On tuotto
-                    elyy = -1
+                    etumerkki = -1
 
                 Case 4 To 9                 ' "*** + " On kulu
-                    elyy = 1
+                    etumerkki = 1
 
                 Case 1                 ' "*** + " On KULU
-                    elyy = 1
+                    etumerkki = 1
 
                 Case 2                 ' "*** + " On Tuotto
-                    elyy = -1
+                    etumerkki = -1
             End Select
         End If
 
 
-        frmGrafiikka.Chart1.Titles.Add(ContainerCode)
+        frmGrafiikka.Chart1.Titles.Add(riviOtsikko)
 
         Dim kaavioAlue As ChartArea = frmGrafiikka.Chart1.ChartAreas.Add("Areas1")
         With kaavioAlue
@@ -140,7 +138,7 @@ Public Class frmYleinenGridiFormi
             ElseIf Me.Tag = "frmApuTilikarttaC" Then
                 For i = 2 To grd.Columns.Count - 1
                     ' Add X and Y values to chart. 
-                    .Points.AddXY(grd.Columns(i).HeaderText, elyy * Val("" & grd(i, grd.CurrentRow().Index).Value))
+                    .Points.AddXY(grd.Columns(i).HeaderText, etumerkki * Val("" & grd(i, grd.CurrentRow().Index).Value))
                 Next
             End If
         End With
