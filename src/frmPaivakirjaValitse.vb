@@ -42,11 +42,11 @@ Public Class frmPaivakirjaValitse
 
     Dim olecon As New Data.OleDb.OleDbConnection(strCon)
 
-    Dim MyCommand As New Data.OleDb.OleDbDataAdapter("SELECT * FROM [" & paivakirja & "]", olecon)
+    Dim myDataAdapter As New Data.OleDb.OleDbDataAdapter("SELECT * FROM [" & paivakirja & "]", olecon)
     Dim DtSet As Data.DataSet = New Data.DataSet
     ' The DataSet table is named with the query text itself, so the lookup below must build the
     ' identical string.
-    MyCommand.Fill(DtSet, "SELECT * FROM [" & paivakirja & "]")
+    myDataAdapter.Fill(DtSet, "SELECT * FROM [" & paivakirja & "]")
     ' A closed grid window is disposed and cannot be shown again, so a new one replaces it.
     If frmPaivakirjaC.IsDisposed = True Then
       frmPaivakirjaC = New frmYleinenGridiFormi
