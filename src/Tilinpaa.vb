@@ -410,20 +410,20 @@ Module Tilinpaa
     Function OllaanTilienTasolla(ByVal i As Integer)
         ' Levels 2 and below are never account level. Otherwise the next row with a different
         ' level decides: deeper means row i has children.
-        Static TpIsa As Integer
+        Static seuraavaRivi As Integer
         If TahtienMaara(TPR(i).teksti) <= 2 Then
             OllaanTilienTasolla = False
             Exit Function
         End If
 
         ' Haetaan seuraava rivi, jonka taso poikkeaa rivin i tasosta
-        TpIsa = i + 1
+        seuraavaRivi = i + 1
         ' The scan has no upper bound; it needs a row with a different level before index 400.
-        While TahtienMaara(TPR(TpIsa).teksti) = TahtienMaara(TPR(i).teksti)
-            TpIsa = TpIsa + 1
+        While TahtienMaara(TPR(seuraavaRivi).teksti) = TahtienMaara(TPR(i).teksti)
+            seuraavaRivi = seuraavaRivi + 1
         End While
 
-        If TahtienMaara(TPR(TpIsa).teksti) > TahtienMaara(TPR(i).teksti) Then
+        If TahtienMaara(TPR(seuraavaRivi).teksti) > TahtienMaara(TPR(i).teksti) Then
             OllaanTilienTasolla = False
         Else
             OllaanTilienTasolla = True
@@ -434,8 +434,8 @@ Module Tilinpaa
     Public Function TiliehtoAlaTilista(ByVal ala As String, ByVal yla As String) As String
 
         Static tnro As String
-        Static valiycp As String
-        Static valiala As Integer
+        Static merkki As String
+        Static luvunLoppu As Integer
         Static tnrpala, tnrpyla As String
 
 
@@ -453,29 +453,29 @@ Module Tilinpaa
         tnro = ala.Replace(" ", "")
         TiliehtoAlaTilista = ""
         While tnro <> ""
-            valiala = 0
+            luvunLoppu = 0
             tnrpala = ""
-            While tnro <> "" And valiala <> -1
-                valiycp = Left(tnro, 1)
-                If Asc(valiycp) >= 48 And Asc(valiycp) <= 57 Then
-                    tnrpala = tnrpala & valiycp
+            While tnro <> "" And luvunLoppu <> -1
+                merkki = Left(tnro, 1)
+                If Asc(merkki) >= 48 And Asc(merkki) <= 57 Then
+                    tnrpala = tnrpala & merkki
                 Else
-                    valiala = -1
+                    luvunLoppu = -1
                 End If
                 tnro = Right(tnro, Len(tnro) - 1)
             End While
 
-            If valiycp = "," Or tnro = "" Then
+            If merkki = "," Or tnro = "" Then
                 tnrpyla = tnrpala
-            ElseIf valiycp = "-" Then
-                valiala = 0
+            ElseIf merkki = "-" Then
+                luvunLoppu = 0
                 tnrpyla = ""
-                While tnro <> "" And valiala <> -1
-                    valiycp = Left(tnro, 1)
-                    If Asc(valiycp) >= 48 And Asc(valiycp) <= 57 Then
-                        tnrpyla = tnrpyla & valiycp
+                While tnro <> "" And luvunLoppu <> -1
+                    merkki = Left(tnro, 1)
+                    If Asc(merkki) >= 48 And Asc(merkki) <= 57 Then
+                        tnrpyla = tnrpyla & merkki
                     Else
-                        valiala = -1
+                        luvunLoppu = -1
                     End If
                     tnro = Right(tnro, Len(tnro) - 1)
                 End While
